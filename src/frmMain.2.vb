@@ -51,7 +51,7 @@ Partial Public Class frmMain
         ConnectScanners()
 
         ' Load Label Printers
-        Dim printerConfiguration As New ZebraConfig(App.Configuration.LabelPrinterConfiguration, BinaryResourceReader.ReadInt32(408) <> 0)
+        Dim printerConfiguration As New ZebraConfig(App.Configuration.PrinterName, BinaryResourceReader.ReadInt32(408) <> 0)
         _printerControl = New PrinterControl(printerConfiguration)
         ' Handlers are attached before Connect so that status changes raised while connecting are
         ' caught.
@@ -60,12 +60,12 @@ Partial Public Class frmMain
         AddHandler _printerControl.PrintQueueEmpty, AddressOf HandlePrinterNotSupported
         AddHandler _printerControl.StatusChange, AddressOf OnPrinterStateChanged
         _printerControl.Connect()
-        pbProgress.Position = BinaryResourceReader.ReadInt32(412)
-        pbProgress.Properties.Maximum = BinaryResourceReader.ReadInt32(416)
-        lblShift.Text = StringResourceReader.ReadString(934)
+        ProgressBarControl1.Position = BinaryResourceReader.ReadInt32(412)
+        ProgressBarControl1.Properties.Maximum = BinaryResourceReader.ReadInt32(416)
+        lblCurrentShift.Text = StringResourceReader.ReadString(934)
 
         ' Shift Manager
-        _shiftManager = New ShiftManager(App.Configuration.ShiftStartDate, App.Configuration.ShiftLength, App.Configuration.Period1Hours)
+        _shiftManager = New ShiftManager(App.Configuration.ShiftOneStart, App.Configuration.ShiftTwoStart, App.Configuration.ShiftThreeStart)
         AddHandler _shiftManager.OnShiftChange, AddressOf OnShiftChanged
 
         ' Line Manager (Shift Manager Instance must be loaded)
@@ -75,8 +75,8 @@ Partial Public Class frmMain
         ' Form Validator for Manifest Data
         _inputValidator = New FormValidator()
         AddHandler _inputValidator.ControlValidated, AddressOf frmValidator_ControlValidated
-        _inputValidator.RegisterControl(RSIItemNumm, Nothing, AddressOf ValidateRSIItemNum, BinaryResourceReader.ReadInt32(420) <> 0)
-        _inputValidator.RegisterControl(txtSerialNumber, BinaryResourceReader.ReadInt32(424), BinaryResourceReader.ReadInt32(428), BinaryResourceReader.ReadInt32(432), BinaryResourceReader.ReadInt32(436) <> 0, BinaryResourceReader.ReadInt32(440) <> 0)
+        _inputValidator.RegisterControl(txtPrintRSIItemNumber, Nothing, AddressOf ValidateRSIItemNum, BinaryResourceReader.ReadInt32(420) <> 0)
+        _inputValidator.RegisterControl(txtPrintQty, BinaryResourceReader.ReadInt32(424), BinaryResourceReader.ReadInt32(428), BinaryResourceReader.ReadInt32(432), BinaryResourceReader.ReadInt32(436) <> 0, BinaryResourceReader.ReadInt32(440) <> 0)
         lblLastTag.Text = Nothing
         lblLastBarcode.Text = Nothing
         lblTagCount.Text = StringResourceReader.ReadString(979)
@@ -90,7 +90,7 @@ Partial Public Class frmMain
         AddHandler _mxeControl.ReaderInformationChange, AddressOf OnReaderInformationChanged
         AddHandler _mxeControl.StatusChange, AddressOf OnControlStatusChanged
         AddHandler _mxeControl.RFIDTagsRead, AddressOf OnTagsRead
-        _mxeControl.ConnectToLastKnownHost(App.Configuration.RFIDReaderSerialNumber)
+        _mxeControl.ConnectToLastKnownHost(App.Configuration.ReaderAddress)
         _mxeControl.ReadersSetAntennas(Antennas.All)
         _mxeControl.ReadersSetLowPowerMode(App.Configuration.RFIDReaderLowPowerMode)
         _mxeControl.Connect()
@@ -98,9 +98,14 @@ Partial Public Class frmMain
         ' Form Validator for Validation Data
         _mainFormValidator = New FormValidator()
         AddHandler _mainFormValidator.ControlValidated, AddressOf fvRSI_ControlValidated
-        _mainFormValidator.RegisterControl(ValidationItemNum, Nothing, AddressOf ValidateValidationItemNum, BinaryResourceReader.ReadInt32(448) <> 0)
-        pnlManifest.Select()
+        _mainFormValidator.RegisterControl(txtValidateItemNumber, Nothing, AddressOf ValidateValidationItemNum, BinaryResourceReader.ReadInt32(448) <> 0)
+        Panel2.Select()
         _runMode = RunModes.ManifestData
+
+        ' The item library loads in the background; the form stays disabled until it is done.
+        Me.Enabled = False
+        ppLoading.Visible = True
+        bgwRetrieveRFIDTable.RunWorkerAsync()
     End Sub
 #End Region
 
@@ -190,18 +195,18 @@ Partial Public Class frmMain
         ' matches, they are dropped without notice.
         If _runMode = RunModes.ManifestData Then
             If Regex.IsMatch(Barcode, StringResourceReader.ReadString(1335)) Then
-                Select Case tabMain.SelectedIndex
+                Select Case XtraTabControl1.SelectedIndex
                     Case 0
-                        RSIItemNumm.EditValue = Barcode
+                        txtPrintRSIItemNumber.EditValue = Barcode
                     Case BinaryResourceReader.ReadInt32(556)
-                        ValidationItemNum.EditValue = Barcode
+                        txtValidateItemNumber.EditValue = Barcode
                 End Select
             End If
             ' This check is separate from the item number check, so one barcode matching both
             ' patterns fills both fields.
             If Regex.IsMatch(Barcode, StringResourceReader.ReadString(1404)) Then
-                If tabMain.SelectedIndex = 0 Then
-                    txtSerialNumber.EditValue = Barcode
+                If XtraTabControl1.SelectedIndex = 0 Then
+                    txtPrintQty.EditValue = Barcode
                 End If
             End If
         End If
@@ -213,6 +218,14 @@ Partial Public Class frmMain
         ' The mode is stored first because RefreshRunMode works from the new value.
         _runMode = mode
         RefreshRunMode()
+    End Sub
+
+    Private Sub RefreshRunMode()
+        ' Only a validation run reads tags, flashes the start/stop button and shows the scanning sign.
+        Dim validating As Boolean = (_runMode = RunModes.ValidateRunning)
+        _mxeControl.ChangeState(If(validating, MXeControl.CtrlState.READCONTINUOUS, MXeControl.CtrlState.IDLE))
+        tmrUpdateScanningIcon.Enabled = validating
+        lblScanning.Visible = validating
     End Sub
 #End Region
 End Class

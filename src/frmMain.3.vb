@@ -22,10 +22,10 @@ Partial Public Class frmMain
     ' =================================================================================================
     Protected Function ValidateRSIItemNum(Ctrl As Control) As Boolean
         ' Clear output fields.
-        tbxCALVENEXItemNum.Text = Nothing
+        lblPrintAWCItemNumber.Text = Nothing
         ' Outputs are cleared first so that a failed or empty entry never leaves a previous item's
         ' details on screen.
-        tbxItemDesc.Text = Nothing
+        lblPrintItemDescription.Text = Nothing
 
         If String.IsNullOrEmpty(Ctrl.Text) Then
             Return BinaryResourceReader.ReadInt32(572) <> 0
@@ -42,8 +42,8 @@ Partial Public Class frmMain
         If TryGetItemRecord(rsiNum, ir) Then
 
             ' Set Calvenex and ItemDesc Fields
-            tbxCALVENEXItemNum.Text = ir.CALVENEXItemNumber
-            tbxItemDesc.Text = ir.Description
+            lblPrintAWCItemNumber.Text = ir.CALVENEXItemNumber
+            lblPrintItemDescription.Text = ir.Description
 
             ' Set the item type on the tag manager.
             _tagManager.ItemTypeID = CByte(BinaryResourceReader.ReadInt32(576))
@@ -96,33 +96,37 @@ Partial Public Class frmMain
         Dim ir As ItemRecord = Nothing
         ' The lookup result is not checked, so the entered number must resolve to a record.
         ' Otherwise ir stays Nothing and is dereferenced on the next statement.
-        TryGetItemRecord(tbxRSIItemNum.Text, ir)
+        TryGetItemRecord(txtPrintRSIItemNumber.Text, ir)
 
         ' Name and instantiate the new Run.
-        _currentPrintRun = New PrintRun(ir.CALVENEXItemNumber, ir.RSIItemNumber, ir.Description, CInt(tbxQuantity.Text))
+        _currentPrintRun = New PrintRun(ir.CALVENEXItemNumber, ir.RSIItemNumber, ir.Description, CInt(txtPrintQty.Text))
         BeginPrintRun()
 
         _tagManager.ItemNumber = _currentPrintRun.ItemNumber
 
         '   Enable/Disable Fields
-        btnPrint.Enabled = BinaryResourceReader.ReadInt32(628) <> 0
+        btnPrintStart.Enabled = BinaryResourceReader.ReadInt32(628) <> 0
 
-        btnPause.Text = StringResourceReader.ReadString(1457)
-        btnPause.Enabled = BinaryResourceReader.ReadInt32(632) <> 0
-        pnlItemEntry.Enabled = BinaryResourceReader.ReadInt32(636) <> 0
-        btnStop.Enabled = BinaryResourceReader.ReadInt32(640) <> 0
+        btnPrintPause.Text = StringResourceReader.ReadString(1457)
+        btnPrintPause.Enabled = BinaryResourceReader.ReadInt32(632) <> 0
+        Panel2.Enabled = BinaryResourceReader.ReadInt32(636) <> 0
+        btnPrintCancel.Enabled = BinaryResourceReader.ReadInt32(640) <> 0
 
-        pbrProgress.Position = BinaryResourceReader.ReadInt32(644)
+        ProgressBarControl1.Position = BinaryResourceReader.ReadInt32(644)
         ' The maximum is the run quantity, so the bar position counts labels printed in this run.
-        pbrProgress.Properties.Maximum = _currentPrintRun.PrintQuantity
+        ProgressBarControl1.Properties.Maximum = _currentPrintRun.PrintQuantity
 
 
-        lblProgress.Text = String.Format(StringResourceReader.ReadString(1468), _currentPrintRun.PrintQuantity)
+        lblPrintingLabels.Text = String.Format(StringResourceReader.ReadString(1468), _currentPrintRun.PrintQuantity)
 
         _printingLevel = CType(BinaryResourceReader.ReadInt32(648), PrintingLevel)
 
         SendLabelToPrinter()
 
+    End Sub
+
+    Private Sub BeginPrintRun()
+        Log.WriteMessage(LogLevel.Info, "Print run begun: item {0}, RSI item {1}, {2}, quantity {3}", _currentPrintRun.ItemNumber, _currentPrintRun.RSIItemNumber, _currentPrintRun.Description, _currentPrintRun.PrintQuantity)
     End Sub
 
     Private Sub OnTogglePrintingLevel(sender As Object, e As EventArgs)
@@ -133,14 +137,14 @@ Partial Public Class frmMain
 
             Case CType(BinaryResourceReader.ReadInt32(652), PrintingLevel)
                 _printingLevel = CType(BinaryResourceReader.ReadInt32(664), PrintingLevel)
-                btnPause.Text = StringResourceReader.ReadString(1517)
+                btnPrintPause.Text = StringResourceReader.ReadString(1517)
 
             Case CType(BinaryResourceReader.ReadInt32(656), PrintingLevel)
                 _printingLevel = CType(BinaryResourceReader.ReadInt32(660), PrintingLevel)
                 ' Resuming sends the next label straight away. Pausing only changes the level, so
                 ' labels already sent are not recalled.
                 SendLabelToPrinter()
-                btnPause.Text = StringResourceReader.ReadString(1457)
+                btnPrintPause.Text = StringResourceReader.ReadString(1457)
 
         End Select
 
@@ -152,16 +156,16 @@ Partial Public Class frmMain
 
     Private Sub SetPrintMode(clearFields As Boolean)
         _printingLevel = CType(BinaryResourceReader.ReadInt32(672), PrintingLevel)
-        btnStop.Enabled = BinaryResourceReader.ReadInt32(676) <> 0
+        btnPrintCancel.Enabled = BinaryResourceReader.ReadInt32(676) <> 0
         If clearFields Then
-            tbxRSIItemNum.EditValue = Nothing
-            tbxQuantity.EditValue = Nothing
+            txtPrintRSIItemNumber.EditValue = Nothing
+            txtPrintQty.EditValue = Nothing
         Else
             ' When the inputs are kept, Print is re-enabled only if the validator accepts them as
             ' they stand.
-            btnPrint.Enabled = _inputValidator.IsValid
+            btnPrintStart.Enabled = _inputValidator.IsValid
         End If
-        tbxRSIItemNum.Focus()
+        txtPrintRSIItemNumber.Focus()
     End Sub
 
 #End Region

@@ -23,10 +23,10 @@ Partial Public Class frmMain
             ElseIf response.Length = 8 Then
                 rfidDetails = New RFIDPrintLogRecord(response(AskIDMSimple.EPCData), response(AskIDMSimple.WriteVerification), response(AskIDMSimple.PWrVerification))
             Else
-                Logger.AddToLog(LogLevel.ERROR, "Unknown response received from printer: {0}", New Object() {scanData})
+                Log.WriteMessage(LogLevel.ERROR, "Unknown response received from printer: {0}", New Object() {scanData})
                 rfidDetails = New RFIDPrintLogRecord()
             End If
-            Logger.AddToLog(LogLevel.INFO, "", New Object() {rfidDetails.ToString()})
+            Log.WriteMessage(LogLevel.INFO, "", New Object() {rfidDetails.ToString()})
 
             ' An empty RFIDStatus is the only result that counts as a good write. Only then does
             ' the printed count go up.
@@ -34,37 +34,37 @@ Partial Public Class frmMain
                 _currentPrintRun.PrintedQty += 1
                 ' ProgressBar.Value throws if the count falls outside the bar's Minimum..Maximum
                 ' range.
-                pbPrintProgress.Value = _currentPrintRun.PrintedQty
-                txtScanData.Cursor = Cursors.AppStarting
+                ProgressBarControl1.Value = _currentPrintRun.PrintedQty
+                txtPrintRSIItemNumber.Cursor = Cursors.AppStarting
 
                 ' In once-per-quantity runs, each label needs a new tag. Printing waits for the
                 ' operator instead of sending the next label.
                 If _currentPrintRun.OncePerQuantity Then
                     _printingLevel = PrintingLevel.Quantity
-                    txtScanData.Cursor = Cursors.AppStarting
+                    txtPrintRSIItemNumber.Cursor = Cursors.AppStarting
                     chkFaceTag.Enabled = True
                     chkLabelTag.Enabled = True
 
                     ShowMessageBox("Please scan the next unique tag.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
                 Else
-                    sbStatus.Text = String.Format("Successfully imprinted {0} of {1} labels.", _currentPrintRun.PrintedQty + 1, _currentPrintRun.PrintQuantity)
+                    sbStatus.Text = String.Format("Successfully imprinted {0} of {1} labels.", _currentPrintRun.PrintedQty, _currentPrintRun.PrintQuantity)
 
                     ' Each good reply sends the next label, so a run moves forward one printer
-                    ' reply at a time. It goes on only while the level is still Quantity.
-                    If _printingLevel = PrintingLevel.Quantity Then SendLabelToPrinter()
+                    ' reply at a time. It goes on only while the level is still Quantity and labels remain.
+                    If _printingLevel = PrintingLevel.Quantity AndAlso _currentPrintRun.PrintedQty < _currentPrintRun.PrintQuantity Then SendLabelToPrinter()
                 End If
 
             Else
                 ' Dropping back to the clipboard level stops the automatic chain, because the next
                 ' label is sent only at the Quantity level.
                 _printingLevel = PrintingLevel.SingleTagEPCFromClipboard
-                txtScanData.Cursor = Cursors.Default
+                txtPrintRSIItemNumber.Cursor = Cursors.Default
 
                 ShowMessageBox("RFID Validation error. Clipboard element not imprinted.", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
             End If
         Else
             _printingLevel = PrintingLevel.SingleTagEPCFromClipboard
-            txtScanData.Cursor = Cursors.Default
+            txtPrintRSIItemNumber.Cursor = Cursors.Default
             chkFaceTag.Enabled = True
             chkLabelTag.Enabled = True
             ShowMessageBox("", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
@@ -78,8 +78,8 @@ Partial Public Class frmMain
         epcRaw = Replace(epcRaw, "", "")
         Dim epcDisp As String = ConvertHexToDisplayTag(epcRaw)
 
-        Logger.AddToLog(LogLevel.INFO, String.Format("New EPC determined: {0}", epcRaw), New Object() {})
-        Logger.AddToLog(LogLevel.INFO, String.Format("New SGTIN determined: {0}", epcDisp), New Object() {})
+        Log.WriteMessage(LogLevel.INFO, String.Format("New EPC determined: {0}", epcRaw), New Object() {})
+        Log.WriteMessage(LogLevel.INFO, String.Format("New SGTIN determined: {0}", epcDisp), New Object() {})
         _printerControl.RunCustomCommand(epcDisp)
     End Sub
 
@@ -89,7 +89,7 @@ Partial Public Class frmMain
         _itemRecords.Clear()
         Dim filePath As String = App.Configuration.ItemLibraryPath
         Dim fields As String()
-        Dim delimiter As String = ""
+        Dim delimiter As String = ","
         If File.Exists(filePath) Then
             Using parser As New TextFieldParser(filePath)
                 With parser
@@ -114,16 +114,16 @@ Partial Public Class frmMain
                                     _itemRecords.Add(item.RSIItemNumber, item)
                                 End If
                             Else
-                                Logger.AddToLog(LogLevel.ERROR, "", New Object() {String.Join("", fields)})
+                                Log.WriteMessage(LogLevel.ERROR, "", New Object() {String.Join("", fields)})
                             End If
                         End If
                     Catch ex As Exception
                         ' A bad line is logged, and parsing goes on with the next line.
-                        Logger.AddToLog(LogLevel.ERROR, "", New Object() {parser.LineNumber, parser.ErrorLine})
+                        Log.WriteMessage(LogLevel.ERROR, "", New Object() {parser.LineNumber, parser.ErrorLine})
                     End Try
                 End While
             End Using
-            Logger.AddToLog(LogLevel.INFO, "", New Object() {_itemRecords.Count})
+            Log.WriteMessage(LogLevel.INFO, "", New Object() {_itemRecords.Count})
             If _itemRecords.Count = 0 Then
                 Dim result As DialogResult = MessageBox.Show("", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
@@ -158,7 +158,7 @@ Partial Public Class frmMain
         swWatch.Start()
         LoadItemRecords()
         swWatch.Stop()
-        Logger.AddToLog(LogLevel.INFO, "", New Object() {_itemRecords.Count, swWatch.Elapsed.ToString()})
+        Log.WriteMessage(LogLevel.INFO, "", New Object() {_itemRecords.Count, swWatch.Elapsed.ToString()})
         e.Result = 100
     End Sub
 

@@ -30,13 +30,13 @@ Partial Public Class frmMain
         ' The form is restored first so it comes back whether the task finished, failed or was
         ' cancelled.
         Me.Enabled = True
-        pnlProgress.Visible = False
+        ppLoading.Visible = False
 
         If Not e.Cancelled Then
             If e.Error IsNot Nothing Then
                 ' A failed task is only logged. The user sees no prompt, and the form is still
                 ' re-enabled above.
-                Logger.Log(Logger.LogLevel.Error, "The background printing task failed: {0}", e.Error)
+                Log.WriteMessage(LogLevel.Error, "The background printing task failed: {0}", e.Error)
                 Return
             End If
 
@@ -75,15 +75,25 @@ Partial Public Class frmMain
 
         SetControlReadLevel(Me)
         ' BringToFront puts the panel on top of the other controls before it is made visible.
-        btnMessageBox.BringToFront()
-        btnMessageBox.Visible = True
+        pnlPrintStatusNotification.BringToFront()
+        pnlPrintStatusNotification.Visible = True
     End Sub
 
     ''' <summary>
     ''' Hides the message panel
     ''' </summary>
     Private Sub HideMessageBox()
-        btnMessageBox.Visible = False
+        pnlPrintStatusNotification.Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' Puts the message where it can be read: the window restored and the print page, which holds
+    ''' the message panel, selected.
+    ''' </summary>
+    Private Sub SetControlReadLevel(ctrl As Control)
+        Dim f As Form = ctrl.FindForm()
+        If f.WindowState = FormWindowState.Minimized Then f.WindowState = FormWindowState.Normal
+        XtraTabControl1.SelectedTab = tbpPrintLabels
     End Sub
 
     ''' <summary>
@@ -93,9 +103,9 @@ Partial Public Class frmMain
 
         ' Each icon maps to an index in the panel's image list. None and unknown icons share the
         ' Information image.
-        picMessageIcon.ImageIndex = SetImageIcon(_dialogIcon)
-        lblMessage.Text = _dialogMessage
-        lblMessage.TextAlign = GetContentAlignment(_dialogOptions)
+        lblIcon.ImageIndex = SetImageIcon(_dialogIcon)
+        lblPrintStatus.Text = _dialogMessage
+        lblPrintStatus.TextAlign = GetContentAlignment(_dialogOptions)
 
         SetButtonGridOptions(_dialogButtons, _dialogDefaultButton)
 
@@ -113,7 +123,7 @@ Partial Public Class frmMain
         ' The handler branches on the current printing level, not on the message that was shown.
         ' In labelOnly mode, any button closes the panel and leaves print mode.
         Select Case _printingLevel
-            Case PrintingLevel.labelOnly
+            Case PrintingLevel.SingleTagEPCFromClipboard
                 HideMessageBox()
                 SetPrintMode(False)
             Case PrintingLevel.unverified
@@ -126,11 +136,11 @@ Partial Public Class frmMain
                 If result = Windows.Forms.DialogResult.Ignore Then
                     ' The level is lowered before the label is sent. A later click on the panel
                     ' then takes the labelOnly branch.
-                    _printingLevel = PrintingLevel.labelOnly
+                    _printingLevel = PrintingLevel.SingleTagEPCFromClipboard
                     ' Print and Verify are disabled so no new run starts while the overridden
                     ' label is being sent.
-                    btnPrint.Enabled = False
-                    btnVerify.Enabled = False
+                    btnPrintStart.Enabled = False
+                    btnValidateTagsStartStop.Enabled = False
                     SendLabelToPrinter()
                     HideMessageBox()
                     Return
@@ -143,9 +153,9 @@ Partial Public Class frmMain
                     Return
                 End If
                 If result = Windows.Forms.DialogResult.Ignore Then
-                    _printingLevel = PrintingLevel.labelOnly
-                    btnPrint.Enabled = False
-                    btnVerify.Enabled = False
+                    _printingLevel = PrintingLevel.SingleTagEPCFromClipboard
+                    btnPrintStart.Enabled = False
+                    btnValidateTagsStartStop.Enabled = False
                     SendLabelToPrinter()
                     HideMessageBox()
                 End If
@@ -163,7 +173,7 @@ Partial Public Class frmMain
                                      messageDefault As MessageBoxDefaultButton)
 
         ' Hide all Grid Buttons, they will be enabled when this method is run again
-        Dim gridButtons() As SimpleButton = {btnFix, btnOverride, btnTryAgain}
+        Dim gridButtons() As SimpleButton = {btnPrintStatusOK, btnPrintStatusCancel, btnPrintStatusResume}
         ' Every grid button is hidden first. Without this, a button from an earlier message with
         ' more buttons would stay visible.
         For Each btn In gridButtons
@@ -356,13 +366,13 @@ Partial Public Class frmMain
 
             ' The labels are refreshed from the counters that were just reset, so the screen shows
             ' 0 for both.
-            lblMismatchedTags.Text = _mismatchedTagCount.ToString()
-            lblCopyCount.Text = _copyCount.ToString()
+            lblValidatePassCount.Text = _mismatchedTagCount.ToString()
+            lblValidateFailCount.Text = _copyCount.ToString()
 
             SetRunMode(RunModes.SingleCrate)
 
-            btnLoad.Enabled = True
-            txtBarcode.ReadOnly = False
+            btnValidateTagsStartStop.Enabled = True
+            txtValidateItemNumber.ReadOnly = False
 
             _mxeControl.SetOutputs(0)
         End If

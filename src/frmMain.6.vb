@@ -19,28 +19,28 @@ Partial Public Class frmMain
     Private Sub InitializeForm()
         ' The form is reset only while validation is running; in any other mode this does nothing.
         If _runMode = RunModes.ValidateRunning Then
-            Me.tmrJobTrackingCheck.Enabled = False
+            Me.tmrUpdateScanningIcon.Enabled = False
 
             _mxeControl.ChangeState(MXeControl.CtrlState.IDLE)
 
-            Me.btnEPCTagsGoodBadStart.BackColor = SystemColors.ButtonFace
-            Me.btnEPCTagsGoodBadStart.ForeColor = SystemColors.ControlText
+            Me.btnValidateTagsStartStop.BackColor = SystemColors.ButtonFace
+            Me.btnValidateTagsStartStop.ForeColor = SystemColors.ControlText
 
-            Me.cmbValidationItemNum.Enabled = True
-            Me.cmbValidationItemNum.EditValue = Nothing
-            Me.cmbValidationSecondaryItemDescription.Text = Nothing
-            Me.lblValidationStatus.Text = ""
-            Me.cmbValidationSecondaryNum.Text = Nothing
-            Me.lblPrintersStatus.BackColor = SystemColors.Control
+            Me.txtValidateItemNumber.Enabled = True
+            Me.txtValidateItemNumber.EditValue = Nothing
+            Me.lblValidateCurrentBad.Text = Nothing
+            Me.lblValidatationAWCItemNumber.Text = ""
+            Me.lblValidateCurrentGood.Text = Nothing
+            Me.pnlObsInfo.BackColor = SystemColors.Control
 
             ' The run mode is switched to Idle only after the reader and controls have been reset.
-            SetRunMode(RunModes.Idle)
+            SetRunMode(RunModes.ManifestData)
         End If
     End Sub
 
     Protected Function ValidateValidationItemNum(Ctrl As System.Windows.Forms.Control) As Boolean
-        Me.lblValidationItemDescription.Text = Nothing
-        Me.lblValidationStatus.Text = ""
+        Me.lblValidateItemDescription.Text = Nothing
+        Me.lblValidatationAWCItemNumber.Text = ""
 
         ' This is cleared first so that any failed validation leaves no item number behind.
         _currentItemNumber = Nothing
@@ -56,8 +56,8 @@ Partial Public Class frmMain
                     ' The record's own item number is stored, so later tag comparisons use its
                     ' form rather than the typed text.
                     _currentItemNumber = item.CALVENEXItemNumber
-                    Me.lblValidationItemDescription.Text = item.Description
-                    Me.lblValidationStatus.Text = String.Format("", item.CALVENEXItemNumber)
+                    Me.lblValidateItemDescription.Text = item.Description
+                    Me.lblValidatationAWCItemNumber.Text = String.Format("", item.CALVENEXItemNumber)
                     Return True
                 Else
                     Return False
@@ -70,6 +70,23 @@ Partial Public Class frmMain
 
 #Region "Start Stop Button"
 
+    ''' <summary>
+    '''     Starts a validation run from zero, or stops the one that is going.
+    ''' </summary>
+    Private Sub OnValidateStartStopClick(sender As Object, e As EventArgs)
+        If _runMode = RunModes.ValidateRunning Then
+            InitializeForm()
+        Else
+            _mismatchedTagCount = 0
+            _copyCount = 0
+            _barcodeHistory.Clear()
+            Me.lblValidatePassCount.Text = _mismatchedTagCount.ToString()
+            Me.lblValidateFailCount.Text = _copyCount.ToString()
+            Me.txtValidateItemNumber.Enabled = False
+            SetRunMode(RunModes.ValidateRunning)
+        End If
+    End Sub
+
 
     ''' <summary>
     '''     Toggles the colors of the start/stop button.
@@ -77,12 +94,12 @@ Partial Public Class frmMain
     Private Sub OnRefreshStatus(c As Object, e As EventArgs)
         ' Any start colour other than DarkGreen goes to DarkGreen first, then alternates with
         ' LimeGreen on each call.
-        If Me.btnEPCTagsGoodBadStart.BackColor = Color.DarkGreen Then
-            Me.btnEPCTagsGoodBadStart.BackColor = Color.LimeGreen
-            Me.btnEPCTagsGoodBadStart.ForeColor = SystemColors.ControlText
+        If Me.btnValidateTagsStartStop.BackColor = Color.DarkGreen Then
+            Me.btnValidateTagsStartStop.BackColor = Color.LimeGreen
+            Me.btnValidateTagsStartStop.ForeColor = SystemColors.ControlText
         Else
-            Me.btnEPCTagsGoodBadStart.BackColor = Color.DarkGreen
-            Me.btnEPCTagsGoodBadStart.ForeColor = SystemColors.Control
+            Me.btnValidateTagsStartStop.BackColor = Color.DarkGreen
+            Me.btnValidateTagsStartStop.ForeColor = SystemColors.Control
         End If
     End Sub
 
@@ -114,9 +131,16 @@ Partial Public Class frmMain
                 UpdateItemInfoDependability()
             End If
         Catch ex As Exception
-            Logger.Log(Logger.LogLevel.Error, "", ex.Message)
+            Log.WriteMessage(LogLevel.Error, "", ex.Message)
         End Try
 
+    End Sub
+
+    ''' <summary>
+    '''     The validation page works from the reader, so it is usable only while the reader is connected.
+    ''' </summary>
+    Private Sub UpdateItemInfoDependability()
+        Me.tbpValidationScan.Enabled = CanAutoRun
     End Sub
 
     ''' <summary>
@@ -132,7 +156,7 @@ Partial Public Class frmMain
                 Me.BeginInvoke(New MXeControl.StatusChangeDelegate(AddressOf OnControlStatusChanged), New Object() {sender, newState})
             End If
         Catch ex As Exception
-            Logger.Log(Logger.LogLevel.Error, "", ex.Message)
+            Log.WriteMessage(LogLevel.Error, "", ex.Message)
         End Try
 
     End Sub
@@ -151,7 +175,7 @@ Partial Public Class frmMain
                 Me.BeginInvoke(New MXeControl.ReaderInformationChangeDelegate(AddressOf OnReaderInformationChanged), New Object() {sender, rdrInfo})
             End If
         Catch ex As Exception
-            Logger.Log(Logger.LogLevel.Error, "", ex.Message)
+            Log.WriteMessage(LogLevel.Error, "", ex.Message)
         End Try
 
     End Sub
@@ -171,14 +195,14 @@ Partial Public Class frmMain
             Else
                 ' Reads only change the counts in PreValidating; other modes ignore them.
                 Select Case _runMode
-                    Case RunModes.Idle
+                    Case RunModes.ManifestData
 
-                    Case RunModes.PreValidating
+                    Case RunModes.ValidateRunning
                         UpdateTagCounts(tags)
                 End Select
             End If
         Catch ex As Exception
-            Logger.Log(Logger.LogLevel.Error, "", ex.Message)
+            Log.WriteMessage(LogLevel.Error, "", ex.Message)
         End Try
 
     End Sub
@@ -203,7 +227,7 @@ Partial Public Class frmMain
     '''     Display the current shift for the current shift start date/time
     ''' </summary>
     Private Sub UpdateShiftLabel()
-        Dim l As Label = Me.lblShiftStart
+        Dim l As Label = Me.lblCurrentShift
         Dim s As String = ""
         Dim CurShift As Integer = _shiftManager.CurrentShiftNumber
         l.Text = String.Format(s, CurShift.ToString(), _shiftManager.CurrentShiftStart)
@@ -221,8 +245,8 @@ Partial Public Class frmMain
         Dim totalBad As Integer = 0
         Dim totalEPCGoodExpectedCALVENEXItemNumber As Integer = 0
 
-        Me.cmbValidationSecondaryItemDescription.Text = Nothing
-        Me.cmbValidationSecondaryNum.Text = Nothing
+        Me.lblValidateCurrentBad.Text = Nothing
+        Me.lblValidateCurrentGood.Text = Nothing
 
         For Each tag As RFIDTag In tags
             ' totalCount is reset for every tag, so it is 1 only the first time a TagID is seen.
@@ -262,17 +286,17 @@ Partial Public Class frmMain
             ' LimeGreen.
             If totalBad > 11 Then
                 statusColor = Color.Red
-                Me.cmbValidationSecondaryItemDescription.Text = String.Format("", totalBad)
+                Me.lblValidateCurrentBad.Text = String.Format("", totalBad)
             Else
                 statusColor = Color.LimeGreen
             End If
 
-            Me.cmbValidationSecondaryNum.Text = String.Format("", totalEPCGoodExpectedCALVENEXItemNumber)
+            Me.lblValidateCurrentGood.Text = String.Format("", totalEPCGoodExpectedCALVENEXItemNumber)
         End If
 
-        Me.nmbEPCTagsRead.Text = _mismatchedTagCount.ToString()
-        Me.nmbEPCTagsUnread.Text = _copyCount.ToString()
-        Me.lblPrintersStatus.BackColor = statusColor
+        Me.lblValidatePassCount.Text = _mismatchedTagCount.ToString()
+        Me.lblValidateFailCount.Text = _copyCount.ToString()
+        Me.pnlObsInfo.BackColor = statusColor
 
     End Sub
 

@@ -25,11 +25,19 @@ Partial Public Class frmMain
 
     Private Sub ShowDropDownMenu(sender As Object, e As EventArgs)
         ' Anchors the menu at the button's bottom-left corner.
-        popup_Options.Show(btn_Options.PointToScreen(New System.Drawing.Point(0, btn_Options.Height)), ToolStripDropDownDirection.BelowLeft)
+        cmsMenu.Show(btnMenu.PointToScreen(New System.Drawing.Point(0, btnMenu.Height)), ToolStripDropDownDirection.BelowLeft)
     End Sub
 
     Private Sub ClearPreview(sender As Object, e As EventArgs)
         ResetPreview()
+    End Sub
+
+    ''' <summary> Clears the item entry and what was shown for it. </summary>
+    Private Sub ResetPreview()
+        txtPrintRSIItemNumber.EditValue = Nothing
+        txtPrintQty.EditValue = Nothing
+        lblPrintItemDescription.Text = Nothing
+        lblPrintAWCItemNumber.Text = Nothing
     End Sub
 
     Private Sub ApplyConfiguration(sender As Object, e As EventArgs)
@@ -53,11 +61,11 @@ Partial Public Class frmMain
                 Dim ShiftTwoStart As TimeSpan = App.Configuration.ShiftTwoStart
                 Dim ShiftThreeStart As TimeSpan = App.Configuration.ShiftThreeStart
 
-                Dim DataSource As String = App.Configuration.DataSource
+                Dim DataSource As String = App.Configuration.ItemLibraryPath
 
                 f.ShowDialog()
 
-                If App.Configuration.DataSource <> DataSource Then
+                If App.Configuration.ItemLibraryPath <> DataSource Then
                     LoadItemRecords()
                 End If
 
@@ -125,36 +133,36 @@ Partial Public Class frmMain
 
     Private Sub OnTabPageChanged(ByVal sender As Object, ByVal e As DevExpress.XtraTab.TabPageChangedEventArgs)
         ' Switching tabs stops the flashing and clears the colours of the newly selected header.
-        tmrPageFlash.Enabled = False
+        Timer1.Enabled = False
         ' Index 0 is the primary page, and every other index is treated as the secondary page.
-        If xTabMain.SelectedTabPageIndex = 0 Then
-            xtpPrimary.Appearance.Header.BackColor = Color.Empty
-            xtpPrimary.Appearance.Header.ForeColor = Color.Empty
+        If XtraTabControl1.SelectedTabPageIndex = 0 Then
+            tbpPrintLabels.Appearance.Header.BackColor = Color.Empty
+            tbpPrintLabels.Appearance.Header.ForeColor = Color.Empty
             Return
         End If
-        xtpSecondary.Appearance.Header.BackColor = Color.Empty
-        xtpSecondary.Appearance.Header.ForeColor = Color.Empty
+        tbpValidationScan.Appearance.Header.BackColor = Color.Empty
+        tbpValidationScan.Appearance.Header.ForeColor = Color.Empty
     End Sub
 
     Private Sub OnPageColorUpdate(ByVal sender As Object, ByVal e As EventArgs)
         ' Each timer tick toggles the selected header between red on white and default colours.
-        If xTabMain.SelectedTabPageIndex = 0 Then
-            If xtpPrimary.Appearance.Header.BackColor = Color.Red Then
-                xtpPrimary.Appearance.Header.BackColor = Color.Empty
-                xtpPrimary.Appearance.Header.ForeColor = Color.Empty
+        If XtraTabControl1.SelectedTabPageIndex = 0 Then
+            If tbpPrintLabels.Appearance.Header.BackColor = Color.Red Then
+                tbpPrintLabels.Appearance.Header.BackColor = Color.Empty
+                tbpPrintLabels.Appearance.Header.ForeColor = Color.Empty
                 Return
             End If
-            xtpPrimary.Appearance.Header.BackColor = Color.Red
-            xtpPrimary.Appearance.Header.ForeColor = Color.White
+            tbpPrintLabels.Appearance.Header.BackColor = Color.Red
+            tbpPrintLabels.Appearance.Header.ForeColor = Color.White
             Return
         End If
-        If xtpSecondary.Appearance.Header.BackColor = Color.Red Then
-            xtpSecondary.Appearance.Header.BackColor = Color.Empty
-            xtpSecondary.Appearance.Header.ForeColor = Color.Empty
+        If tbpValidationScan.Appearance.Header.BackColor = Color.Red Then
+            tbpValidationScan.Appearance.Header.BackColor = Color.Empty
+            tbpValidationScan.Appearance.Header.ForeColor = Color.Empty
             Return
         End If
-        xtpSecondary.Appearance.Header.BackColor = Color.Red
-        xtpSecondary.Appearance.Header.ForeColor = Color.White
+        tbpValidationScan.Appearance.Header.BackColor = Color.Red
+        tbpValidationScan.Appearance.Header.ForeColor = Color.White
     End Sub
 
     'Form overrides dispose to clean up the component list.

@@ -71,7 +71,7 @@ Partial Public Class frmMain
 
     Private _barcodeHistory As List(Of String)
 
-    Private _awcReader As AWC96
+    Private _awcReader As CALVENEX96
     Private _palletCount As Integer
 
     ''' <summary>
@@ -108,6 +108,14 @@ Partial Public Class frmMain
 #End Region
 
 #Region " Form Validation "
+
+    Private Sub frmValidator_ControlValidated(sender As FormValidator, ctrl As Control, isValid As Boolean)
+        btnPrintStart.Enabled = _inputValidator.IsValid
+    End Sub
+
+    Private Sub fvRSI_ControlValidated(sender As FormValidator, ctrl As Control, isValid As Boolean)
+        btnValidateTagsStartStop.Enabled = _mainFormValidator.IsValid
+    End Sub
 
 #End Region
 

@@ -1,0 +1,126 @@
+Imports RenleTro.CabineTRACK.CALVENEX
+Imports RenleTro.RFID.EPCglobal
+Imports RenleTro.Zebra.BarcodeEngine
+Imports Xunit
+
+''' <summary>One test a job, through frmMain as the program joins it.</summary>
+Public Class JobTests
+
+    <Fact>
+    Public Sub ItemNumbersAreCheckedOnBothPages()
+        Using h As New Harness(tags:="")
+            h.WaitFor(Function() h.Form.tbpValidationScan.Enabled)
+            h.Form.txtPrintRSIItemNumber.Text = "R-2"
+            Assert.Equal("X7654321", h.Form.lblPrintAWCItemNumber.Text)
+            Assert.Equal("30 x 48, grain W", h.Form.lblPrintItemDescription.Text)
+            h.Form.txtPrintRSIItemNumber.Text = "R-9"
+            Assert.Equal("", h.Form.lblPrintAWCItemNumber.Text)
+            Assert.Equal("", h.Form.lblPrintItemDescription.Text)
+
+            h.Form.txtValidateItemNumber.Text = "R-1"
+            Assert.Equal("24 x 36, grain L", h.Form.lblValidateItemDescription.Text)
+            Assert.True(h.Form.btnValidateTagsStartStop.Enabled)
+            h.Form.txtValidateItemNumber.Text = "R-9"
+            Assert.False(h.Form.btnValidateTagsStartStop.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ScannedBarcodeFillsThePrintPageFields()
+        Using h As New Harness()
+            Dim scan As New BarcodeScanData(" R-1 " & vbCr)
+            Task.Run(Sub() h.Call("OnBarcodeRead", Nothing, scan)).Wait()
+            h.WaitFor(Function() h.Form.txtPrintRSIItemNumber.Text = "R-1")
+            Assert.Equal("W1234567", h.Form.lblPrintAWCItemNumber.Text)
+            Assert.Equal(Color.LightGreen, h.Form.lblBarcodeStatus.BackColor)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintRunWritesItsQuantityOfDistinctLabelsAndStops()
+        Using h As New Harness()
+            h.Form.txtPrintRSIItemNumber.Text = "R-1"
+            h.Form.txtPrintQty.Text = "3"
+            h.Call("OnFormLoad", h.Form.btnPrintStart, EventArgs.Empty)
+            h.WaitFor(Function() h.Form.ProgressBarControl1.Position = 3)
+            h.Pump(500)
+            Dim labels = h.SpoolLines()
+            Assert.Equal(3, labels.Distinct().Count())
+            Assert.Equal(3, labels.Length)
+            For Each label In labels
+                Assert.Equal("W1234567", CALVENEX96.TryDecode(label.Replace("-", "")).ItemCode)
+            Next
+            Assert.Equal("Successfully imprinted 3 of 3 labels.", h.Form.sbStatus.Text)
+            Assert.False(h.Form.pnlPrintStatusNotification.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FailedWriteStopsTheRunAndItsMessageReturnsToPrintMode()
+        Using h As New Harness()
+            h.Form.txtPrintRSIItemNumber.Text = "R-1"
+            h.Form.txtPrintQty.Text = "3"
+            IO.File.Delete(h.Spool)
+            h.Call("OnFormLoad", h.Form.btnPrintStart, EventArgs.Empty)
+            h.WaitFor(Function() h.Form.pnlPrintStatusNotification.Visible)
+            Assert.Equal(0, h.Form.ProgressBarControl1.Position)
+            Assert.False(h.Form.btnPrintStatusOK.Visible)
+            Assert.Equal("OK", h.Form.btnPrintStatusResume.Text)
+            h.Form.btnPrintStatusResume.PerformClick()
+            Assert.False(h.Form.pnlPrintStatusNotification.Visible)
+            Assert.Equal(PrintingLevel.Quantity, h.Field("_printingLevel"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ValidationRunCountsUniqueGoodAndBadTags()
+        Dim good1 = New CALVENEX96(60, 1, 0, 0, "W1234567", 1).ToString()
+        Dim good2 = New CALVENEX96(60, 1, 0, 0, "W1234567", 2).ToString()
+        Dim other = New CALVENEX96(60, 1, 0, 0, "X7654321", 1).ToString()
+        Using h As New Harness(tags:=String.Join(vbLf, good1, good2, other, "E2801160600002"))
+            h.WaitFor(Function() h.Form.lblReaderStatus.BackColor = Color.LightGreen)
+            h.Form.XtraTabControl1.SelectedTab = h.Form.tbpValidationScan
+            h.Form.txtValidateItemNumber.Text = "R-1"
+            h.Form.btnValidateTagsStartStop.PerformClick()
+            h.WaitFor(Function() h.Form.lblValidatePassCount.Text = "2" AndAlso h.Form.lblValidateFailCount.Text = "2")
+            h.WaitFor(Function() h.Form.btnValidateTagsStartStop.BackColor = Color.LimeGreen)
+            Assert.True(h.Form.lblScanning.Visible)
+            h.Pump(1200)
+            Assert.Equal("2", h.Form.lblValidatePassCount.Text)
+
+            h.Form.btnValidateTagsStartStop.PerformClick()
+            Assert.Equal("", h.Form.txtValidateItemNumber.Text)
+            Assert.False(h.Form.lblScanning.Visible)
+            h.Form.txtValidateItemNumber.Text = "R-2"
+            h.Form.btnValidateTagsStartStop.PerformClick()
+            Assert.Equal("0", h.Form.lblValidatePassCount.Text)
+            h.WaitFor(Function() h.Form.lblValidatePassCount.Text = "1" AndAlso h.Form.lblValidateFailCount.Text = "3")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StatusLineShowsEachDevice()
+        Using h As New Harness(tags:="", printer:=False)
+            h.WaitFor(Function() h.Form.lblReaderStatus.BackColor = Color.LightGreen)
+            Assert.Equal("Reader: " & h.FilePath("tags"), h.Form.lblReaderStatus.Text)
+            Assert.Equal(Color.LightCoral, h.Form.lblPrinterStatus.BackColor)
+            Assert.True(h.Form.tbpValidationScan.Enabled)
+            IO.File.Delete(h.FilePath("tags"))
+            h.WaitFor(Function() h.Form.lblReaderStatus.BackColor = Color.LightGray)
+            Assert.False(h.Form.tbpValidationScan.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClosingStopsReaderAndPrinter()
+        Using h As New Harness(tags:="")
+            Dim reader As RenleTro.RFID.ThingMagic.MXeControl = h.Field("_mxeControl")
+            Dim printer As RenleTro.Zebra.Printing.PrinterControl = h.Field("_printerControl")
+            h.WaitFor(Function() reader.IsConnected)
+            Assert.True(printer.IsConnected)
+            h.Form.mnuExit.PerformClick()
+            Assert.False(reader.IsConnected)
+            Assert.False(printer.IsConnected)
+        End Using
+    End Sub
+End Class
