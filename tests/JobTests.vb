@@ -123,4 +123,53 @@ Public Class JobTests
             Assert.False(printer.IsConnected)
         End Using
     End Sub
+
+    <Theory>
+    <InlineData("secret")>
+    <InlineData("wrong")>
+    Public Sub OptionsAreEditableOnlyAfterTheRightPassword(password As String)
+        Using h As New Harness(tags:="")
+            Dim library = h.FilePath("other.csv")
+            IO.File.WriteAllText(library, "R-7,P123456789,1,2,L")
+            Dim shifts = h.Field("_shiftManager")
+            Dim readOnlyShown As Boolean = False
+            Dim messageShown As Boolean = False
+            Dim answer As New Timer With {.Interval = 50}
+            AddHandler answer.Tick,
+                Sub()
+                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                        If TypeOf f Is frmEnterPassword Then
+                            CType(f, frmEnterPassword).txtPassword.Text = password
+                            CType(f, frmEnterPassword).btnOK.PerformClick()
+                        ElseIf TypeOf f Is frmOptions Then
+                            Dim options = CType(f, frmOptions)
+                            readOnlyShown = options.Fields("ItemLibraryPath").ReadOnly
+                            options.Fields("ItemLibraryPath").Text = library
+                            options.Fields("ShiftOneStart").Text = "05:00:00"
+                            If options.btnOK.Enabled Then options.btnOK.PerformClick() Else options.btnCancel.PerformClick()
+                        ElseIf f IsNot h.Form Then
+                            messageShown = True
+                            f.Close()
+                        End If
+                    Next
+                End Sub
+            answer.Start()
+            Try
+                h.Form.mnuOptions.PerformClick()
+            Finally
+                answer.Dispose()
+            End Try
+            h.Form.txtPrintRSIItemNumber.Text = "R-7"
+            If password = "secret" Then
+                Assert.False(readOnlyShown Or messageShown)
+                Assert.Equal("P123456789", h.Form.lblPrintAWCItemNumber.Text)
+                Assert.NotSame(shifts, h.Field("_shiftManager"))
+                App.Configuration.Reset()
+            Else
+                Assert.True(readOnlyShown And messageShown)
+                Assert.Equal("", h.Form.lblPrintAWCItemNumber.Text)
+                Assert.Same(shifts, h.Field("_shiftManager"))
+            End If
+        End Using
+    End Sub
 End Class
