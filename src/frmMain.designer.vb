@@ -162,6 +162,7 @@ Partial Class frmMain
         'btnPrintStart
         Me.btnPrintStart.Location = New Point(140, 180)
         Me.btnPrintStart.Name = "btnPrintStart"
+        Me.btnPrintStart.Enabled = False
         Me.btnPrintStart.Size = New Size(100, 34)
         Me.btnPrintStart.TabIndex = 6
         Me.btnPrintStart.Text = "Print"
@@ -261,6 +262,7 @@ Partial Class frmMain
         'btnValidateTagsStartStop
         Me.btnValidateTagsStartStop.Location = New Point(10, 96)
         Me.btnValidateTagsStartStop.Name = "btnValidateTagsStartStop"
+        Me.btnValidateTagsStartStop.Enabled = False
         Me.btnValidateTagsStartStop.Size = New Size(160, 40)
         Me.btnValidateTagsStartStop.TabIndex = 4
         Me.btnValidateTagsStartStop.Text = "Start / Stop"

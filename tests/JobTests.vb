@@ -13,6 +13,10 @@ Public Class JobTests
             h.Form.txtPrintRSIItemNumber.Text = "R-2"
             Assert.Equal("X7654321", h.Form.lblPrintAWCItemNumber.Text)
             Assert.Equal("30 x 48, grain W", h.Form.lblPrintItemDescription.Text)
+            h.Form.txtPrintQty.Text = "4"
+            h.Form.btnPrintClear.PerformClick()
+            Assert.Equal("", h.Form.txtPrintQty.Text & h.Form.lblPrintAWCItemNumber.Text)
+            h.Form.txtPrintRSIItemNumber.Text = "R-2"
             h.Form.txtPrintRSIItemNumber.Text = "R-9"
             Assert.Equal("", h.Form.lblPrintAWCItemNumber.Text)
             Assert.Equal("", h.Form.lblPrintItemDescription.Text)
@@ -112,13 +116,28 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub SelectedPageHeaderFlashesUntilThePageChanges()
+        Using h As New Harness()
+            h.WaitFor(Function() h.Form.tbpPrintLabels.Appearance.Header.BackColor = Color.Red)
+            h.WaitFor(Function() h.Form.tbpPrintLabels.Appearance.Header.BackColor = Color.Empty)
+            h.Form.XtraTabControl1.SelectedTab = h.Form.tbpValidationScan
+            h.Pump(600)
+            Assert.False(h.Form.Timer1.Enabled)
+            Assert.Equal(Color.Empty, h.Form.tbpValidationScan.Appearance.Header.BackColor)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ClosingStopsReaderAndPrinter()
         Using h As New Harness(tags:="")
             Dim reader As RenleTro.RFID.ThingMagic.MXeControl = h.Field("_mxeControl")
             Dim printer As RenleTro.Zebra.Printing.PrinterControl = h.Field("_printerControl")
             h.WaitFor(Function() reader.IsConnected)
             Assert.True(printer.IsConnected)
+            h.Form.btnMenu.PerformClick()
+            Assert.True(h.Form.cmsMenu.Visible)
             h.Form.mnuExit.PerformClick()
+            Assert.True(h.Form.IsDisposed)
             Assert.False(reader.IsConnected)
             Assert.False(printer.IsConnected)
         End Using
