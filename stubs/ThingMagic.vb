@@ -17,9 +17,6 @@ Namespace RenleTro.RFID.ThingMagic
         Private _busy As Integer
         Private _reported As Boolean
         Private _state As CtrlState
-        Private _antennas As Antennas
-        Private _lowPower As Boolean
-        Private _outputs As Integer
 
         Public Enum CtrlState
             IDLE
@@ -44,16 +41,14 @@ Namespace RenleTro.RFID.ThingMagic
             ReaderAddress = address
         End Sub
 
+        ' A tag file has no antennas, power mode or outputs: these three settings have nothing to act on.
         Public Sub ReadersSetAntennas(antennas As Antennas)
-            _antennas = antennas
         End Sub
 
         Public Sub ReadersSetLowPowerMode(lowPower As Boolean)
-            _lowPower = lowPower
         End Sub
 
         Public Sub SetOutputs(outputs As Integer)
-            _outputs = outputs
         End Sub
 
         Public Sub ChangeState(state As CtrlState)
