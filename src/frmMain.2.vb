@@ -101,11 +101,6 @@ Partial Public Class frmMain
         _mainFormValidator.RegisterControl(txtValidateItemNumber, Nothing, AddressOf ValidateValidationItemNum, BinaryResourceReader.ReadInt32(448) <> 0)
         Panel2.Select()
         _runMode = RunModes.ManifestData
-
-        ' The item library loads in the background; the form stays disabled until it is done.
-        Me.Enabled = False
-        ppLoading.Visible = True
-        bgwRetrieveRFIDTable.RunWorkerAsync()
     End Sub
 #End Region
 

@@ -340,6 +340,12 @@ Partial Public Class frmMain
     ''' Actions needed once the form is shown
     ''' </summary>
     Private Sub frmMain_Shown(sender As Object, e As EventArgs)
+        ' The item library loads in the background; the form stays disabled until it is done. Under
+        ' Mono a form disabled before it is first shown takes no clicks once enabled again.
+        Me.Enabled = False
+        ppLoading.Visible = True
+        bgwRetrieveRFIDTable.RunWorkerAsync()
+
         ' Nothing loads automatically unless CanAutoRun is true. Run modes other than these two
         ' also load nothing.
         If CanAutoRun Then

@@ -26,8 +26,11 @@ Friend NotInheritable Class Harness
         App.Configuration.ReaderAddress = FilePath("tags")
         App.Configuration.AdministratorPassword = EncryptString("secret")
         Form = New frmMain()
+        ' The library load starts when the window is shown; wait until it has ended.
+        Dim loaded As Boolean = False
+        AddHandler Form.bgwRetrieveRFIDTable.RunWorkerCompleted, Sub() loaded = True
         Form.Show()
-        WaitFor(Function() Form.Enabled AndAlso Not Form.ppLoading.Visible)
+        WaitFor(Function() loaded AndAlso Form.Enabled AndAlso Not Form.ppLoading.Visible)
     End Sub
 
     Public ReadOnly Property Spool As String
