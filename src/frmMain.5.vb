@@ -121,7 +121,7 @@ Partial Public Class frmMain
         Dim result As DialogResult = CType(sender, SimpleButton).DialogResult
 
         ' The handler branches on the current printing level, not on the message that was shown.
-        ' In labelOnly mode, any button closes the panel and leaves print mode.
+        ' In SingleTagEPCFromClipboard mode, any button closes the panel and leaves print mode.
         Select Case _printingLevel
             Case PrintingLevel.SingleTagEPCFromClipboard
                 HideMessageBox()
@@ -135,7 +135,7 @@ Partial Public Class frmMain
                 End If
                 If result = Windows.Forms.DialogResult.Ignore Then
                     ' The level is lowered before the label is sent. A later click on the panel
-                    ' then takes the labelOnly branch.
+                    ' then takes the SingleTagEPCFromClipboard branch.
                     _printingLevel = PrintingLevel.SingleTagEPCFromClipboard
                     ' Print and Verify are disabled so no new run starts while the overridden
                     ' label is being sent.

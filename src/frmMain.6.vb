@@ -33,7 +33,7 @@ Partial Public Class frmMain
             Me.lblValidateCurrentGood.Text = Nothing
             Me.pnlObsInfo.BackColor = SystemColors.Control
 
-            ' The run mode is switched to Idle only after the reader and controls have been reset.
+            ' The run mode is switched to ManifestData only after the reader and controls have been reset.
             SetRunMode(RunModes.ManifestData)
         End If
     End Sub
@@ -193,7 +193,7 @@ Partial Public Class frmMain
             If Me.InvokeRequired Then
                 Me.BeginInvoke(New MXeControl.RFIDTagsReadDelegate(AddressOf OnTagsRead), New Object() {sender, tags})
             Else
-                ' Reads only change the counts in PreValidating; other modes ignore them.
+                ' Reads only change the counts in ValidateRunning; other modes ignore them.
                 Select Case _runMode
                     Case RunModes.ManifestData
 
