@@ -94,9 +94,8 @@ Partial Public Class frmMain
 
         ' Get an ItemRecord from the RsiitemNum.
         Dim ir As ItemRecord = Nothing
-        ' The lookup result is not checked, so the entered number must resolve to a record.
-        ' Otherwise ir stays Nothing and is dereferenced on the next statement.
-        TryGetItemRecord(txtPrintRSIItemNumber.Text, ir)
+        ' A number with no record in the library starts no run.
+        If Not TryGetItemRecord(txtPrintRSIItemNumber.Text, ir) Then Return
 
         ' Name and instantiate the new Run.
         _currentPrintRun = New PrintRun(ir.CALVENEXItemNumber, ir.RSIItemNumber, ir.Description, CInt(txtPrintQty.Text))

@@ -126,6 +126,9 @@ Partial Public Class frmMain
             Case PrintingLevel.SingleTagEPCFromClipboard
                 HideMessageBox()
                 SetPrintMode(False)
+            Case PrintingLevel.Quantity
+                ' The operator acknowledges the request to scan the next tag; the run stays as it is.
+                HideMessageBox()
             Case PrintingLevel.unverified
                 If result = Windows.Forms.DialogResult.Retry Then
                     ' Try it again, maybe the user fixed the issue

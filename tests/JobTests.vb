@@ -43,8 +43,10 @@ Public Class JobTests
     <Fact>
     Public Sub PrintRunWritesItsQuantityOfDistinctLabelsAndStops()
         Using h As New Harness()
-            h.Form.txtPrintRSIItemNumber.Text = "R-1"
             h.Form.txtPrintQty.Text = "3"
+            h.Form.txtPrintRSIItemNumber.Text = "R-9"
+            h.Call("OnFormLoad", h.Form.btnPrintStart, EventArgs.Empty)
+            h.Form.txtPrintRSIItemNumber.Text = "R-1"
             h.Call("OnFormLoad", h.Form.btnPrintStart, EventArgs.Empty)
             h.WaitFor(Function() h.Form.ProgressBarControl1.Position = 3)
             h.Pump(500)

@@ -78,7 +78,7 @@ Public Class RuleTests
             h.SetField("_currentPrintRun", New PrintRun("W1234567", "R-1", "", 1))
             h.Form.ProgressBarControl1.Properties.Maximum = 1
             CType(h.Field("_tagManager"), TagManager).ItemNumber = "W1234567"
-            For Each level In {PrintingLevel.Board, PrintingLevel.Unverified, PrintingLevel.Verified}
+            For Each level In {PrintingLevel.Board, PrintingLevel.Quantity, PrintingLevel.Unverified, PrintingLevel.Verified}
                 For Each result In {DialogResult.Ignore, DialogResult.Retry}
                     h.Call("ShowMessageBox", "", MessageBoxButtons.AbortRetryIgnore, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
                     h.SetField("_printingLevel", level)
