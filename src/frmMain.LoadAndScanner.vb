@@ -73,15 +73,15 @@ Partial Public Class frmMain
         UpdateShiftLabel()
 
         ' Form Validator for Manifest Data
-        _inputValidator = New FormValidator()
-        AddHandler _inputValidator.ControlValidated, AddressOf frmValidator_ControlValidated
-        _inputValidator.RegisterControl(txtPrintRSIItemNumber, Nothing, AddressOf ValidateRSIItemNum, BinaryResourceReader.ReadInt32(420) <> 0)
-        _inputValidator.RegisterControl(txtPrintQty, BinaryResourceReader.ReadInt32(424), BinaryResourceReader.ReadInt32(428), BinaryResourceReader.ReadInt32(432), BinaryResourceReader.ReadInt32(436) <> 0, BinaryResourceReader.ReadInt32(440) <> 0)
+        _printValidator = New FormValidator()
+        AddHandler _printValidator.ControlValidated, AddressOf PrintValidator_ControlValidated
+        _printValidator.RegisterControl(txtPrintRSIItemNumber, Nothing, AddressOf ValidateRSIItemNum, BinaryResourceReader.ReadInt32(420) <> 0)
+        _printValidator.RegisterControl(txtPrintQty, BinaryResourceReader.ReadInt32(424), BinaryResourceReader.ReadInt32(428), BinaryResourceReader.ReadInt32(432), BinaryResourceReader.ReadInt32(436) <> 0, BinaryResourceReader.ReadInt32(440) <> 0)
         lblLastTag.Text = Nothing
         lblLastBarcode.Text = Nothing
         lblTagCount.Text = StringResourceReader.ReadString(979)
         lblLabelCount.Text = StringResourceReader.ReadString(979)
-        _barcodeHistory = New List(Of String)()
+        _seenTagIDs = New List(Of String)()
 
         ' Load RFID Reader
         _mxeControl = New MXeControl()
@@ -96,9 +96,9 @@ Partial Public Class frmMain
         _mxeControl.Connect()
 
         ' Form Validator for Validation Data
-        _mainFormValidator = New FormValidator()
-        AddHandler _mainFormValidator.ControlValidated, AddressOf fvRSI_ControlValidated
-        _mainFormValidator.RegisterControl(txtValidateItemNumber, Nothing, AddressOf ValidateValidationItemNum, BinaryResourceReader.ReadInt32(448) <> 0)
+        _validationValidator = New FormValidator()
+        AddHandler _validationValidator.ControlValidated, AddressOf ValidationValidator_ControlValidated
+        _validationValidator.RegisterControl(txtValidateItemNumber, Nothing, AddressOf ValidateValidationItemNum, BinaryResourceReader.ReadInt32(448) <> 0)
         Panel2.Select()
         _runMode = RunModes.ManifestData
     End Sub

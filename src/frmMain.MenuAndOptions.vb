@@ -61,11 +61,11 @@ Partial Public Class frmMain
                 Dim ShiftTwoStart As TimeSpan = App.Configuration.ShiftTwoStart
                 Dim ShiftThreeStart As TimeSpan = App.Configuration.ShiftThreeStart
 
-                Dim DataSource As String = App.Configuration.ItemLibraryPath
+                Dim ItemLibraryPath As String = App.Configuration.ItemLibraryPath
 
                 f.ShowDialog()
 
-                If App.Configuration.ItemLibraryPath <> DataSource Then
+                If App.Configuration.ItemLibraryPath <> ItemLibraryPath Then
                     LoadItemRecords()
                 End If
 

@@ -26,7 +26,7 @@ Partial Public Class frmMain
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    Private Sub PrintWorker_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs)
+    Private Sub OnLoadWorkCompleted(sender As Object, e As RunWorkerCompletedEventArgs)
         ' The form is restored first so it comes back whether the task finished, failed or was
         ' cancelled.
         Me.Enabled = True
@@ -183,23 +183,23 @@ Partial Public Class frmMain
             btn.Visible = False
         Next
 
-        Dim lstButtonNamelst = GetButtonList(_dialogButtons)
+        Dim buttonResults = GetButtonList(_dialogButtons)
         Dim defaultbutton = GetDefaultButtonIndex(CInt(_dialogDefaultButton))
         ' The buttons fill the rightmost slots of the three. For example, OKCancel gives two
-        ' buttons, so the offset is 3 - 2 = 1: btnOverride and btnTryAgain are used and btnFix
-        ' stays hidden. GetButtonList never returns more than three entries, so the index stays in
-        ' range.
-        Dim NumbofButtons = gridButtons.Length - lstButtonNamelst.Count
+        ' buttons, so the offset is 3 - 2 = 1: btnPrintStatusCancel and btnPrintStatusResume are used
+        ' and btnPrintStatusOK stays hidden. GetButtonList never returns more than three entries, so
+        ' the index stays in range.
+        Dim buttonOffset = gridButtons.Length - buttonResults.Count
 
         ' Move the button arrangement to the right hand side
-        For btnNum = 0 To lstButtonNamelst.Count - 1
+        For btnNum = 0 To buttonResults.Count - 1
 
-            Dim tButton = gridButtons(NumbofButtons + btnNum)
+            Dim tButton = gridButtons(buttonOffset + btnNum)
 
-            tButton.Text = GetButtonText(lstButtonNamelst(btnNum))
+            tButton.Text = GetButtonText(buttonResults(btnNum))
             ' The DialogResult stored here is what GridButton_Click reads back, so a button's
             ' caption and its result always come from the same list entry.
-            tButton.DialogResult = lstButtonNamelst(btnNum)
+            tButton.DialogResult = buttonResults(btnNum)
             tButton.Visible = True
 
             ' defaultbutton is a position in the button list, not in the grid. If it is past the
@@ -356,7 +356,7 @@ Partial Public Class frmMain
                 Case RunModes.SingleCrate
                     LoadSingleCrateMode()
                 Case RunModes.MultiCrate
-                    InitializeForm()
+                    StopValidationRun()
             End Select
         End If
     End Sub
@@ -366,17 +366,17 @@ Partial Public Class frmMain
         ' The mode is checked again here. Calling this outside single-crate mode then leaves the
         ' counters, history and outputs untouched.
         If _runMode = RunModes.SingleCrate Then
-            _mismatchedTagCount = 0
-            _copyCount = 0
+            _goodTagCount = 0
+            _badTagCount = 0
 
-            ' _barcodeHistory must already be created before this runs, because Clear is called on
+            ' _seenTagIDs must already be created before this runs, because Clear is called on
             ' it directly.
-            _barcodeHistory.Clear()
+            _seenTagIDs.Clear()
 
             ' The labels are refreshed from the counters that were just reset, so the screen shows
             ' 0 for both.
-            lblValidatePassCount.Text = _mismatchedTagCount.ToString()
-            lblValidateFailCount.Text = _copyCount.ToString()
+            lblValidatePassCount.Text = _goodTagCount.ToString()
+            lblValidateFailCount.Text = _badTagCount.ToString()
 
             SetRunMode(RunModes.SingleCrate)
 

@@ -90,7 +90,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OnFormLoad(sender As Object, e As EventArgs)
+    Private Sub OnPrintStartClick(sender As Object, e As EventArgs)
 
         ' Get an ItemRecord from the RsiitemNum.
         Dim ir As ItemRecord = Nothing
@@ -149,7 +149,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OnPrintModeClick(sender As Object, e As EventArgs)
+    Private Sub OnPrintCancelClick(sender As Object, e As EventArgs)
         SetPrintMode(BinaryResourceReader.ReadInt32(668) <> 0)
     End Sub
 
@@ -162,7 +162,7 @@ Partial Public Class frmMain
         Else
             ' When the inputs are kept, Print is re-enabled only if the validator accepts them as
             ' they stand.
-            btnPrintStart.Enabled = _inputValidator.IsValid
+            btnPrintStart.Enabled = _printValidator.IsValid
         End If
         txtPrintRSIItemNumber.Focus()
     End Sub

@@ -16,7 +16,7 @@ Imports RenleTro.RFID.EPCglobal
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private Sub InitializeForm()
+    Private Sub StopValidationRun()
         ' The form is reset only while validation is running; in any other mode this does nothing.
         If _runMode = RunModes.ValidateRunning Then
             Me.tmrUpdateScanningIcon.Enabled = False
@@ -75,13 +75,13 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub OnValidateStartStopClick(sender As Object, e As EventArgs)
         If _runMode = RunModes.ValidateRunning Then
-            InitializeForm()
+            StopValidationRun()
         Else
-            _mismatchedTagCount = 0
-            _copyCount = 0
-            _barcodeHistory.Clear()
-            Me.lblValidatePassCount.Text = _mismatchedTagCount.ToString()
-            Me.lblValidateFailCount.Text = _copyCount.ToString()
+            _goodTagCount = 0
+            _badTagCount = 0
+            _seenTagIDs.Clear()
+            Me.lblValidatePassCount.Text = _goodTagCount.ToString()
+            Me.lblValidateFailCount.Text = _badTagCount.ToString()
             Me.txtValidateItemNumber.Enabled = False
             SetRunMode(RunModes.ValidateRunning)
         End If
@@ -241,25 +241,25 @@ Partial Public Class frmMain
 
         Dim statusColor As Color = SystemColors.Control
 
-        Dim totalCount As Integer = 0
+        Dim newTagCount As Integer = 0
         Dim totalBad As Integer = 0
-        Dim totalEPCGoodExpectedCALVENEXItemNumber As Integer = 0
+        Dim totalGood As Integer = 0
 
         Me.lblValidateCurrentBad.Text = Nothing
         Me.lblValidateCurrentGood.Text = Nothing
 
         For Each tag As RFIDTag In tags
-            ' totalCount is reset for every tag, so it is 1 only the first time a TagID is seen.
+            ' newTagCount is reset for every tag, so it is 1 only the first time a TagID is seen.
             ' The running totals grow once per unique tag, while totalBad and the good count count
             ' every read in this batch. For example, three reads of one new off-item tag give
-            ' totalBad 3 but add only 1 to _copyCount.
-            totalCount = 0
-            ' _barcodeHistory is kept across calls and is not cleared here, so a tag seen in an
+            ' totalBad 3 but add only 1 to _badTagCount.
+            newTagCount = 0
+            ' _seenTagIDs is kept across calls and is not cleared here, so a tag seen in an
             ' earlier batch adds nothing to the running totals.
-            If Not _barcodeHistory.Contains(tag.TagID) Then
+            If Not _seenTagIDs.Contains(tag.TagID) Then
                 ' unique
-                _barcodeHistory.Add(tag.TagID)
-                totalCount = 1
+                _seenTagIDs.Add(tag.TagID)
+                newTagCount = 1
             End If
 
             ' A tag whose EPC data is not CALVENEX96 counts as bad, the same as one with a different
@@ -268,13 +268,13 @@ Partial Public Class frmMain
             If calvenex Is Nothing Then
                 ' bad
                 totalBad = totalBad + 1
-                _copyCount += totalCount
+                _badTagCount += newTagCount
             ElseIf calvenex.ItemCode = _currentItemNumber Then
-                totalEPCGoodExpectedCALVENEXItemNumber = totalEPCGoodExpectedCALVENEXItemNumber + 1
-                _mismatchedTagCount += totalCount
+                totalGood = totalGood + 1
+                _goodTagCount += newTagCount
             Else
                 totalBad += 1
-                _copyCount += totalCount
+                _badTagCount += newTagCount
             End If
         Next
 
@@ -291,11 +291,11 @@ Partial Public Class frmMain
                 statusColor = Color.LimeGreen
             End If
 
-            Me.lblValidateCurrentGood.Text = String.Format("", totalEPCGoodExpectedCALVENEXItemNumber)
+            Me.lblValidateCurrentGood.Text = String.Format("", totalGood)
         End If
 
-        Me.lblValidatePassCount.Text = _mismatchedTagCount.ToString()
-        Me.lblValidateFailCount.Text = _copyCount.ToString()
+        Me.lblValidatePassCount.Text = _goodTagCount.ToString()
+        Me.lblValidateFailCount.Text = _badTagCount.ToString()
         Me.pnlObsInfo.BackColor = statusColor
 
     End Sub

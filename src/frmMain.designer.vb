@@ -166,7 +166,7 @@ Partial Class frmMain
         Me.btnPrintStart.Size = New Size(100, 34)
         Me.btnPrintStart.TabIndex = 6
         Me.btnPrintStart.Text = "Print"
-        AddHandler Me.btnPrintStart.Click, AddressOf Me.OnFormLoad
+        AddHandler Me.btnPrintStart.Click, AddressOf Me.OnPrintStartClick
         'btnPrintClear
         Me.btnPrintClear.Location = New Point(250, 180)
         Me.btnPrintClear.Name = "btnPrintClear"
@@ -235,7 +235,7 @@ Partial Class frmMain
         Me.btnPrintCancel.Size = New Size(100, 34)
         Me.btnPrintCancel.TabIndex = 10
         Me.btnPrintCancel.Text = "Cancel"
-        AddHandler Me.btnPrintCancel.Click, AddressOf Me.OnPrintModeClick
+        AddHandler Me.btnPrintCancel.Click, AddressOf Me.OnPrintCancelClick
         'tbpValidationScan
         Me.tbpValidationScan.Controls.AddRange(New Control() {Me.Label4, Me.txtValidateItemNumber, Me.lblValidateItemDescription, Me.lblValidatationAWCItemNumber, Me.btnValidateTagsStartStop, Me.lblScanning, Me.pnlObsInfo})
         Me.tbpValidationScan.Name = "tbpValidationScan"
@@ -391,7 +391,7 @@ Partial Class frmMain
         Me.bgwRetrieveRFIDTable.WorkerReportsProgress = True
         AddHandler Me.bgwRetrieveRFIDTable.DoWork, AddressOf Me.OnLoadWorkDoWork
         AddHandler Me.bgwRetrieveRFIDTable.ProgressChanged, AddressOf Me.OnLoadWorkProgressChanged
-        AddHandler Me.bgwRetrieveRFIDTable.RunWorkerCompleted, AddressOf Me.PrintWorker_RunWorkerCompleted
+        AddHandler Me.bgwRetrieveRFIDTable.RunWorkerCompleted, AddressOf Me.OnLoadWorkCompleted
         'frmMain
         Me.ClientSize = New Size(800, 560)
         Me.Controls.AddRange(New Control() {Me.XtraTabControl1, Me.TableLayoutPanel1, Me.ppLoading})

@@ -45,10 +45,10 @@ Partial Public Class frmMain
 
     Private _barcodeEngine As RenleTro.Zebra.BarcodeEngine.BarcodeEngine
     Private _activeScanner As RenleTro.Zebra.BarcodeEngine.scanner = Nothing
-    Private _mainFormValidator As FormValidator
+    Private _validationValidator As FormValidator
 
     Private _mxeControl As MXeControl
-    Private _inputValidator As FormValidator
+    Private _printValidator As FormValidator
 
     Private _printerControl As PrinterControl
 
@@ -66,10 +66,10 @@ Partial Public Class frmMain
     Private _isBusy As Boolean
     Private _actionButton As Button
     Private _currentItemNumber As String
-    Private _mismatchedTagCount As Integer
-    Private _copyCount As Integer
+    Private _goodTagCount As Integer
+    Private _badTagCount As Integer
 
-    Private _barcodeHistory As List(Of String)
+    Private _seenTagIDs As List(Of String)
 
     Private _awcReader As CALVENEX96
     Private _palletCount As Integer
@@ -109,12 +109,12 @@ Partial Public Class frmMain
 
 #Region " Form Validation "
 
-    Private Sub frmValidator_ControlValidated(sender As FormValidator, ctrl As Control, isValid As Boolean)
-        btnPrintStart.Enabled = _inputValidator.IsValid
+    Private Sub PrintValidator_ControlValidated(sender As FormValidator, ctrl As Control, isValid As Boolean)
+        btnPrintStart.Enabled = _printValidator.IsValid
     End Sub
 
-    Private Sub fvRSI_ControlValidated(sender As FormValidator, ctrl As Control, isValid As Boolean)
-        btnValidateTagsStartStop.Enabled = _mainFormValidator.IsValid
+    Private Sub ValidationValidator_ControlValidated(sender As FormValidator, ctrl As Control, isValid As Boolean)
+        btnValidateTagsStartStop.Enabled = _validationValidator.IsValid
     End Sub
 
 #End Region

@@ -45,9 +45,9 @@ Public Class JobTests
         Using h As New Harness()
             h.Form.txtPrintQty.Text = "3"
             h.Form.txtPrintRSIItemNumber.Text = "R-9"
-            h.Call("OnFormLoad", h.Form.btnPrintStart, EventArgs.Empty)
+            h.Call("OnPrintStartClick", h.Form.btnPrintStart, EventArgs.Empty)
             h.Form.txtPrintRSIItemNumber.Text = "R-1"
-            h.Call("OnFormLoad", h.Form.btnPrintStart, EventArgs.Empty)
+            h.Call("OnPrintStartClick", h.Form.btnPrintStart, EventArgs.Empty)
             h.WaitFor(Function() h.Form.ProgressBarControl1.Position = 3)
             h.Pump(500)
             Dim labels = h.SpoolLines()
@@ -67,7 +67,7 @@ Public Class JobTests
             h.Form.txtPrintRSIItemNumber.Text = "R-1"
             h.Form.txtPrintQty.Text = "3"
             IO.File.Delete(h.Spool)
-            h.Call("OnFormLoad", h.Form.btnPrintStart, EventArgs.Empty)
+            h.Call("OnPrintStartClick", h.Form.btnPrintStart, EventArgs.Empty)
             h.WaitFor(Function() h.Form.pnlPrintStatusNotification.Visible)
             Assert.Equal(0, h.Form.ProgressBarControl1.Position)
             Assert.False(h.Form.btnPrintStatusOK.Visible)
