@@ -125,11 +125,11 @@ Partial Public Class frmMain
             End Using
             Log.WriteMessage(LogLevel.INFO, "", New Object() {_itemRecords.Count})
             If _itemRecords.Count = 0 Then
-                Dim result As DialogResult = MessageBox.Show("", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show("", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
             End If
         Else
-            Dim result As DialogResult = MessageBox.Show("", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show("", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End If
     End Sub
 
@@ -150,7 +150,6 @@ Partial Public Class frmMain
     ''' The sender of this function will be a BackgroundWorker.
     ''' </param>
     Private Sub OnLoadWorkDoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
-        Dim barkeeper As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
         ' Result stays 0 unless LoadItemRecords returns.
         e.Result = 0
 

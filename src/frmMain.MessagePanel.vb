@@ -43,11 +43,11 @@ Partial Public Class frmMain
             ' CInt(Nothing) is 0 in Visual Basic. A worker that sets no result is therefore also
             ' reported as unfinished.
             If CInt(e.Result) = 0 Then
-                Dim result As DialogResult = MessageBox.Show("The label printing task did not finish.", "Label Printer", _
-                                                             MessageBoxButtons.OK, _
-                                                             MessageBoxIcon.Warning, _
-                                                             MessageBoxDefaultButton.Button1, _
-                                                             CType(0, MessageBoxOptions))
+                MessageBox.Show("The label printing task did not finish.", "Label Printer", _
+                                MessageBoxButtons.OK, _
+                                MessageBoxIcon.Warning, _
+                                MessageBoxDefaultButton.Button1, _
+                                CType(0, MessageBoxOptions))
             End If
         End If
     End Sub

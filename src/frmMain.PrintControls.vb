@@ -181,9 +181,7 @@ Partial Public Class frmMain
         End If
 
 
-        Dim s = String.Format(StringResourceReader.ReadString(1530), If(ready, StringResourceReader.ReadString(1572), StringResourceReader.ReadString(1555)))
-
-        lblPrinterStatus.Text = s
+        lblPrinterStatus.Text = String.Format(StringResourceReader.ReadString(1530), If(ready, StringResourceReader.ReadString(1572), StringResourceReader.ReadString(1555)))
 
         lblPrinterStatus.BackColor = If(ready, Color.LightGreen, Color.LightCoral)
         lblPrinterStatus.ForeColor = If(ready, Color.DarkGreen, Color.DarkRed)
@@ -199,9 +197,7 @@ Partial Public Class frmMain
             ready = _barcodeEngine.DeviceCount > BinaryResourceReader.ReadInt32(688)
         End If
 
-        Dim s = String.Format(StringResourceReader.ReadString(1587), If(ready, StringResourceReader.ReadString(1572), StringResourceReader.ReadString(1555)))
-
-        lblBarcodeStatus.Text = s
+        lblBarcodeStatus.Text = String.Format(StringResourceReader.ReadString(1587), If(ready, StringResourceReader.ReadString(1572), StringResourceReader.ReadString(1555)))
 
         lblBarcodeStatus.BackColor = If(ready, Color.LightGreen, Color.LightCoral)
 

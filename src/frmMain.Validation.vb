@@ -227,10 +227,7 @@ Partial Public Class frmMain
     '''     Display the current shift for the current shift start date/time
     ''' </summary>
     Private Sub UpdateShiftLabel()
-        Dim l As Label = Me.lblCurrentShift
-        Dim s As String = ""
-        Dim CurShift As Integer = _shiftManager.CurrentShiftNumber
-        l.Text = String.Format(s, CurShift.ToString(), _shiftManager.CurrentShiftStart)
+        Me.lblCurrentShift.Text = String.Format("", _shiftManager.CurrentShiftNumber.ToString(), _shiftManager.CurrentShiftStart)
     End Sub
 
 
